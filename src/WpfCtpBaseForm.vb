@@ -1,0 +1,4 @@
+' Code half of a WinForms UserControl; the designer partial supplies Dispose.
+Public Class WpfCtpBaseForm
+
+End Class
