@@ -5,3 +5,7 @@ Public Class ChatSession
     Public Property Title As String
     Public Property Messages As List(Of ChatMessage)
 End Class
+
+' One message of a chat session.
+Public Class ChatMessage
+End Class

@@ -44,3 +44,9 @@ Friend NotInheritable Class CheckReport
     End Get
   End Property
 End Class
+
+''' <summary>
+''' 单个校验项。
+''' </summary>
+Friend NotInheritable Class CheckSpec
+End Class

@@ -85,3 +85,15 @@ Friend NotInheritable Class DocumentModel
     End Get
   End Property
 End Class
+
+''' <summary>
+''' 文档中的单个表格快照。
+''' </summary>
+Friend NotInheritable Class DocTableInfo
+End Class
+
+''' <summary>
+''' 文档中的单个图片锚点。
+''' </summary>
+Friend NotInheritable Class DocImageAnchor
+End Class

@@ -65,6 +65,15 @@ Namespace Global.Microsoft.Office.Tools
         Private ReadOnly _native As Core.CustomTaskPane
         Private ReadOnly _fallback As WordPlug.TaskPaneHost
 
+        Friend Sub New(control As System.Windows.Forms.Control, title As String,
+                       window As Microsoft.Office.Interop.Word.Window, native As Core.CustomTaskPane)
+            _control = control
+            _window = window
+            _native = native
+            If native Is Nothing Then _fallback = New WordPlug.TaskPaneHost(control, title, window)
+            Me.Title = title
+        End Sub
+
         Public ReadOnly Property IsNative As Boolean
             Get
                 Return _native IsNot Nothing
@@ -162,6 +171,20 @@ Namespace Global.Microsoft.Office.Tools
         ''' application's own task pane collection.
         ''' </summary>
         Private ReadOnly _items As New List(Of CustomTaskPane)
+
+        Public Sub New(app As Microsoft.Office.Interop.Word.Application)
+            _app = app
+        End Sub
+
+        ''' <summary>
+        ''' Word hands native panes only to a COM add-in's pane factory, which this wrapper is not
+        ''' given, so every pane added here is the fallback, beside the active window.
+        ''' </summary>
+        Public Function Add(control As System.Windows.Forms.UserControl, title As String) As CustomTaskPane
+            Dim pane As New CustomTaskPane(control, title, _app.ActiveWindow, Nothing)
+            _items.Add(pane)
+            Return pane
+        End Function
 
         Public ReadOnly Property Count As Integer
             Get
