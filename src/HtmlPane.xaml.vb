@@ -18,6 +18,12 @@ Partial Public Class HtmlPane
     Private _pageReady As Boolean
     Private ReadOnly _pending As New List(Of String)()
 
+    Public Sub New(pageName As String, focus As String)
+        InitializeComponent()
+        _pageName = pageName
+        _focus = focus
+    End Sub
+
     Public ReadOnly Property PageName As String
         Get
             Return _pageName

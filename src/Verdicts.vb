@@ -3,5 +3,5 @@ Friend NotInheritable Class Verdicts
     Friend Const Ok As String = "ok"
     Friend Const Bad As String = "bad"
     Friend Const Unknown As String = "unknown"
-    Friend Const NotApply As String = "na"
+    Friend Const NotApply As String = "n/a"
 End Class

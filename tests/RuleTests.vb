@@ -20,12 +20,12 @@ Public Class RuleTests
   <Fact>
   Public Sub ReportsCountByVerdictAndCheckReportFloorsPassed()
     Dim report As New ComplianceReport(New List(Of ComplianceItem) From {
-      New ComplianceItem("font", "Font", "bad", "SimSun", "Arial", fixable:=True),
-      New ComplianceItem("size", "Size", "bad", "12", "10"),
+      New ComplianceItem("font", "Font", Verdicts.Bad, "SimSun", "Arial", fixable:=True),
+      New ComplianceItem("size", "Size", Verdicts.Bad, "12", "10"),
       New ComplianceItem("margin", "Margin", "Bad", "25", "20", fixable:=True),
-      New ComplianceItem("indent", "Indent", "ok", "2", "2", fixable:=True),
-      New ComplianceItem("color", "Color", "unknown", "", ""),
-      New ComplianceItem("tab", "Tab", "n/a", "", "")})
+      New ComplianceItem("indent", "Indent", Verdicts.Ok, "2", "2", fixable:=True),
+      New ComplianceItem("color", "Color", Verdicts.Unknown, "", ""),
+      New ComplianceItem("tab", "Tab", Verdicts.NotApply, "", "")})
     Assert.Equal({6, 1, 2, 1, 1}, {report.Total, report.OkCount, report.BadCount, report.UnknownCount, report.NotApplyCount})
     Assert.Equal(1, report.FixableBadCount)
     Assert.Equal(1, report.UnfixableBadCount)
