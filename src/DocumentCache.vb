@@ -133,10 +133,12 @@ Friend NotInheritable Class ModelCacheCore
                            maxAgeSeconds As Double,
                            hitCounter As Object) As DocumentModel
     Dim cached As DocumentModel = Nothing
+    Dim startGen As Long
     SyncLock _lock
       If _model IsNot Nothing AndAlso Not _dirty AndAlso _model.AgeSeconds <= maxAgeSeconds Then
         cached = _model
       End If
+      startGen = _gen
     End SyncLock
     If cached IsNot Nothing Then
       ' Only the Nothing check matters here. GetCurrent passes the hit value just to mark the call
@@ -155,11 +157,12 @@ Friend NotInheritable Class ModelCacheCore
 
     SyncLock _lock
       ' Checks again after the capture: if another thread stored a fresh model in the meantime,
-      ' this snapshot is dropped and the stored one is returned.
+      ' this snapshot is dropped and the stored one is returned. If Invalidate ran during the
+      ' capture (the generation moved), the snapshot is stored but stays dirty.
       If _model Is Nothing OrElse _dirty OrElse _model.AgeSeconds > maxAgeSeconds Then
         _model = built
-        _dirty = False
-        _dirtyReason = ""
+        _dirty = (_gen <> startGen)
+        If Not _dirty Then _dirtyReason = ""
         _captures += 1
         _gen += 1
       End If

@@ -32,4 +32,15 @@ Public Class DocumentCacheTests
     Assert.NotSame(first, cache.GetCurrent(Function() New DocumentModel("a.docx", 0, "x"), 0.01))
     Assert.Equal(0, cache.Hits)
   End Sub
+
+  <Fact>
+  Public Sub InvalidateDuringCaptureKeepsTheSnapshotStale()
+    Dim cache As New ModelCacheCore()
+    Dim first = cache.GetCurrent(Function()
+                                   cache.Invalidate("write tool ran")
+                                   Return New DocumentModel("a.docx", 0, "x")
+                                 End Function)
+    Assert.True(cache.IsStale())
+    Assert.NotSame(first, cache.GetCurrent(Function() New DocumentModel("a.docx", 0, "x")))
+  End Sub
 End Class
