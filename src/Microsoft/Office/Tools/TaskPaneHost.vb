@@ -7,7 +7,7 @@ Imports WordPlug
 Imports Microsoft.Office.Interop.Word
 Imports System.Windows.Forms
 Imports System.Windows.Controls
-Imports System.Windows.Integration
+Imports System.Windows.Forms.Integration
 Imports System.Windows.Threading
 
 ''' <summary>
