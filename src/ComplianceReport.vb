@@ -35,7 +35,7 @@ Friend NotInheritable Class ComplianceItem
     Get
       ' Case-sensitive, so a verdict of "Bad" is not bad here and is missed by BadCount and
       ' FixableBadCount.
-      Return Verdict = "bad"
+      Return Verdict = Verdicts.Bad
     End Get
   End Property
 End Class
@@ -76,22 +76,22 @@ Friend NotInheritable Class ComplianceReport
   End Property
   Friend ReadOnly Property OkCount As Integer
     Get
-      Return CountBy("ok")
+      Return CountBy(Verdicts.Ok)
     End Get
   End Property
   Friend ReadOnly Property BadCount As Integer
     Get
-      Return CountBy("bad")
+      Return CountBy(Verdicts.Bad)
     End Get
   End Property
   Friend ReadOnly Property UnknownCount As Integer
     Get
-      Return CountBy("unknown")
+      Return CountBy(Verdicts.Unknown)
     End Get
   End Property
   Friend ReadOnly Property NotApplyCount As Integer
     Get
-      Return CountBy("n/a")
+      Return CountBy(Verdicts.NotApply)
     End Get
   End Property
 
