@@ -99,11 +99,11 @@ Partial Friend NotInheritable Class DestructiveGate
     If items IsNot Nothing AndAlso indexSelector IsNot Nothing Then
       ' Example: indexes 5, -1, 5, 7 keep only the items for 5 and 7. The first item for each
       ' index wins, and input order is preserved.
-      Dim went As New HashSet(Of Integer)()
+      Dim seen As New HashSet(Of Integer)()
       For Each it In items
         Dim ix = indexSelector(it)
         ' 去重，跳过无效序号
-        If ix < 0 OrElse Not went.Add(ix) Then Continue For
+        If ix < 0 OrElse Not seen.Add(ix) Then Continue For
         live.Add(New GateItem(it, detail))
         idxs.Add(ix)
       Next

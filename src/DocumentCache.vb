@@ -125,7 +125,7 @@ Friend NotInheritable Class ModelCacheCore
   Friend Sub EnsureFresh(captureFactory As Func(Of DocumentModel),
                          Optional maxAgeSeconds As Double = DefaultMaxAgeSeconds)
     ' Passing Nothing as the counter argument keeps this path from counting a hit.
-    Dim ignored = Acquire(captureFactory, maxAgeSeconds, Nothing)
+    Acquire(captureFactory, maxAgeSeconds, Nothing)
   End Sub
 
   ' ---- 私有：单点捕获，命中省 COM ----
